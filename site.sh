@@ -12,7 +12,7 @@ start() {
         DEBIAN_FRONTEND=noninteractive apt-get install -y --no-install-recommends mono-fastcgi-server4 nginx-light mariadb-server; }
     # MySql.Data can't open a connection to MariaDB 10.10+ without this old-mode.
     printf '[mariadb]\nold-mode=UTF8_IS_UTF8MB3,NO_NULL_COLLATION_IDS\n' > /etc/mysql/mariadb.conf.d/90-old-mode.cnf
-    service mariadb start
+    service mariadb restart
     if ! mariadb -uroot -e 'USE pos' 2>/dev/null; then
         mariadb -uroot -e "CREATE DATABASE pos CHARACTER SET utf8mb4; CREATE USER IF NOT EXISTS pos@localhost IDENTIFIED BY 'pos'; GRANT ALL ON pos.* TO pos@localhost"
         mariadb -uroot pos < src/schema.sql
