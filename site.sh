@@ -50,8 +50,8 @@ EOF
 }
 
 stop() {
-    [ -f $RUN/nginx.pid ] && nginx -c $RUN/nginx.conf -s stop
-    [ -f $RUN/mono.pid ] && kill $(cat $RUN/mono.pid) 2>/dev/null
+    [ -f $RUN/nginx.pid ] && nginx -c $RUN/nginx.conf -s stop || true
+    [ -f $RUN/mono.pid ] && kill $(cat $RUN/mono.pid) 2>/dev/null || true
     rm -f $RUN/mono.pid
     service mariadb stop
 }
