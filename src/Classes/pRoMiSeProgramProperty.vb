@@ -3,11 +3,10 @@ Namespace pRoMiSeProgramProperty
 
         ' The value of a program property stored in the database, 0 where none is stored.
         Public Shared Function GetProgramPropertyValueInDB(ByVal objDB As CDBUtil, ByVal objCnn As MySqlConnection, ByVal programTypeID As Integer, ByVal propertyTypeID As Integer, ByVal propertyID As Integer, ByVal shopID As Integer) As Integer
-            Dim values As List(Of ClsWebInventory.PropertyValue_Data) = objDB.Query(Of ClsWebInventory.PropertyValue_Data)(
-                "SELECT PropertyValue FROM programpropertyvalue WHERE ProgramTypeID=@p0 AND PropertyTypeID=@p1 AND PropertyID=@p2 AND ShopID=@p3",
-                objCnn, programTypeID, propertyTypeID, propertyID, shopID)
-            If values.Count = 0 Then Return 0
-            Return values(0).PropertyValue
+            Dim value As New ClsWebInventory.PropertyValue_Data
+            objDB.QueryRow("SELECT PropertyValue FROM programpropertyvalue WHERE ProgramTypeID=@p0 AND PropertyTypeID=@p1 AND PropertyID=@p2 AND ShopID=@p3",
+                           objCnn, value, "", programTypeID, propertyTypeID, propertyID, shopID)
+            Return value.PropertyValue
         End Function
     End Class
 End Namespace
