@@ -9,6 +9,7 @@ End Namespace
 
 Namespace CrystalDecisions.CrystalReports.Engine
     Public Class ReportDocument
+        Implements IDisposable
         Private dataSource As DataSet
 
         Public Sub Load(ByVal filename As String)
@@ -26,6 +27,11 @@ Namespace CrystalDecisions.CrystalReports.Engine
             response.Flush()
             response.SuppressContent = True
             HttpContext.Current.ApplicationInstance.CompleteRequest()
+        End Sub
+
+        ' Releases the report and the data set it was given.
+        Public Sub Dispose() Implements IDisposable.Dispose
+            dataSource = Nothing
         End Sub
     End Class
 End Namespace

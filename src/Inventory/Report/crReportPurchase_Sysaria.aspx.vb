@@ -64,11 +64,12 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
             objInv = New POSInventoryPOROModule.POSInventoryPOROModule(objDB, objCnn, staffID, InvId, langID)
             If LoadNewDocument(CInt(Request.QueryString("DocumentShopID")), CInt(Request.QueryString("DocumentID")), 0, 0, resultText) Then
                 Dim dsPrint As DataSet = GenarateDataset()
-                Dim reports As New ReportDocument()
-                CrReport.Visible = False
-                reports.Load(crPath)
-                reports.SetDataSource(dsPrint)
-                reports.ExportToHttpResponse(ExportFormatType.PortableDocFormat, Response, False, ("Document"))
+                Using reports As New ReportDocument()
+                    CrReport.Visible = False
+                    reports.Load(crPath)
+                    reports.SetDataSource(dsPrint)
+                    reports.ExportToHttpResponse(ExportFormatType.PortableDocFormat, Response, False, ("Document"))
+                End Using
             End If
 
         Catch ex As Exception
