@@ -63,6 +63,10 @@ Public Class PurchaseReportTests
         Dim page As String = Print("LangID=1&DocumentID=999")
         Assert.Contains("id=""form1""", page)
         Assert.DoesNotContain("<NewDataSet>", page)
+        ' A failure shows a plain message, not the exception and its stack trace.
+        page = Print("LangID=1&DocumentID=abc")
+        Assert.Contains("The document could not be printed.", page)
+        Assert.DoesNotContain("Exception", page)
     End Sub
 
     <Fact>

@@ -73,7 +73,7 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
             End If
 
         Catch ex As Exception
-            Response.Write(ex.ToString())
+            Response.Write("The document could not be printed.")
         End Try
     End Sub
 
