@@ -54,7 +54,7 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
             If Request.QueryString("StaffRoleID") IsNot Nothing And IsNumeric(Request.QueryString("StaffRoleID")) Then
                 staffRoleID = CInt(Request.QueryString("StaffRoleID"))
             End If
-            Me.pms_url = ("&LangID=" + langID.ToString + "&StaffID=" + staffID.ToString + "&StaffRoleID=" + staffRoleID.ToString + "&InvenID=" + Request.QueryString("InvenID"))
+            Me.pms_url = "&LangID=" + langID.ToString + "&StaffID=" + staffID.ToString + "&StaffRoleID=" + staffRoleID.ToString + "&InvenID=" + Request.QueryString("InvenID")
 
             Dim resultText As String = ""
             Dim shopList As New List(Of Shop_Data)
@@ -68,7 +68,7 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
                     CrReport.Visible = False
                     reports.Load(crPath)
                     reports.SetDataSource(dsPrint)
-                    reports.ExportToHttpResponse(ExportFormatType.PortableDocFormat, Response, False, ("Document"))
+                    reports.ExportToHttpResponse(ExportFormatType.PortableDocFormat, Response, False, "Document")
                 End Using
             End If
 
@@ -196,10 +196,10 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
             drv_docheader("VendorCode") = VendorInfo.VendorCode
             drv_docheader("VendorName") = VendorInfo.VendorName
             Dim address1 As New System.Text.StringBuilder
-            address1.Append((VendorInfo.VendorAddress1.ToString() + "  "))
-            address1.Append((VendorInfo.VendorAddress2.ToString() + "  "))
-            address1.Append((VendorInfo.VendorCity.ToString() + "  "))
-            address1.Append((VendorInfo.VendorProvinceName.ToString() + "  "))
+            address1.Append(VendorInfo.VendorAddress1.ToString() + "  ")
+            address1.Append(VendorInfo.VendorAddress2.ToString() + "  ")
+            address1.Append(VendorInfo.VendorCity.ToString() + "  ")
+            address1.Append(VendorInfo.VendorProvinceName.ToString() + "  ")
             address1.Append(VendorInfo.VendorZipCode.ToString())
             Address = address1.ToString
             drv_docheader("VendorAddress1") = Address
