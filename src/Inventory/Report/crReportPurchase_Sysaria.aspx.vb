@@ -100,13 +100,9 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
 
         Dim i As Integer
         Dim j As Integer
-        Dim netPrice As Decimal
-        Dim totalVAT As Decimal
-        Dim grandtotal As Decimal
         Dim resultText As String = ""
         Dim shopInfo As New Shop_Data
         Dim StaffInfo As Staff_Data
-        Dim Address As String = ""
 
         '//////////////////// Genarate Structure of DataTable of Document Header //////////////////////// 
         dtDocHeader.Clear()
@@ -201,8 +197,7 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
             address1.Append(VendorInfo.VendorCity.ToString() + "  ")
             address1.Append(VendorInfo.VendorProvinceName.ToString() + "  ")
             address1.Append(VendorInfo.VendorZipCode.ToString())
-            Address = address1.ToString
-            drv_docheader("VendorAddress1") = Address
+            drv_docheader("VendorAddress1") = address1.ToString
             drv_docheader("VendorAddress2") = ""
             drv_docheader("VendorCity") = ""
             drv_docheader("ProvinceName") = ""
@@ -349,10 +344,7 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
         drv_docsum("Discount") = docData.DocSummary.Discount
         drv_docsum("NetPrice") = docData.DocSummary.NetPrice
         drv_docsum("TotalVAT") = docData.DocSummary.TotalVAT
-        netPrice = docData.DocSummary.NetPrice
-        totalVAT = docData.DocSummary.TotalVAT
-        grandtotal = netPrice + totalVAT
-        drv_docsum("GrandTotal") = grandtotal
+        drv_docsum("GrandTotal") = docData.DocSummary.NetPrice + docData.DocSummary.TotalVAT
         If langID = 2 Then
             drv_docsum("GrandTotalText") = pRoMiSeUtil.pRoMiSeUtil.ConvertMoneyToAlphabet(docData.DocSummary.GrandTotal)
         Else
@@ -362,7 +354,6 @@ Partial Public Class Inventory_Report_CRReportPurchase_Sysaria
         dsPrint.Tables.Add(dtDocSum)
 
         Dim compInfo As New Company_Data
-        Dim dtCompany As New DataTable
         Dim iValue As Integer = 0
         Dim bValue As Boolean = False
         iValue = ProgramPropertyFunction.GetProgramPropertyValueInDB(objDB, objCnn, 3, 1, 16, 0)
